@@ -1,0 +1,155 @@
+Imports System.Drawing.Printing
+Imports System.IO
+Imports PdfSharp.Drawing
+Imports PdfSharp.Pdf
+
+''' <summary>
+''' Draws the order summary in gdtbMain, a page for each store. gintPrintType says what is done with
+''' it: 1 shows it on screen, 2 prints it at once, 3 writes it as a PDF file.
+''' </summary>
+Partial Public Class mFrmRptPrint
+
+    ' The row of gdtbMain the next page starts with, and the page number.
+    Private mintRow As Integer
+    Private mintPage As Integer
+
+    Sub New()
+
+        ' この呼び出しは、Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+        ' InitializeComponent() 呼び出しの後で初期化処理を追加します。
+
+    End Sub
+
+    Private Sub mFrmRptPrint_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+
+        Select Case gintPrintType
+            Case PrintType.PRINT '画面表示
+                PrintPreviewControl1.Document = PrintDocument1
+
+            Case PrintType.DIRECT_PRINT '即印字
+                If Len(Trim(gstrPrinterNm)) > 0 Then
+                    PrintDocument1.PrinterSettings.PrinterName = gstrPrinterNm
+                End If
+                PrintDocument1.PrintController = New StandardPrintController
+                PrintDocument1.Print()
+                Me.Close()
+
+            Case PrintType.PDF 'ＰＤＦ作成
+                Call subWritePdf()
+                Me.Close()
+        End Select
+
+    End Sub
+
+    Private Sub mFrmRptPrint_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+
+        Select Case e.KeyCode
+            Case Keys.PageDown
+                PrintPreviewControl1.StartPage = PrintPreviewControl1.StartPage + 1
+            Case Keys.PageUp
+                PrintPreviewControl1.StartPage = Math.Max(PrintPreviewControl1.StartPage - 1, 0)
+            Case Keys.Escape
+                Me.Close()
+        End Select
+
+    End Sub
+
+    ''' <summary>
+    ''' The pages are drawn through a PreviewPrintController and each is added to the PDF as an image.
+    ''' </summary>
+    Private Sub subWritePdf()
+        Dim objController As New PreviewPrintController
+
+        PrintDocument1.PrintController = objController
+        PrintDocument1.Print()
+
+        Using objPdf As New PdfDocument
+            For Each objPageInfo As PreviewPageInfo In objController.GetPreviewPageInfo()
+                Dim objPage As PdfPage = objPdf.AddPage()
+                ' PhysicalSize is in hundredths of an inch, the PDF page in points.
+                objPage.Width = XUnit.FromPoint(objPageInfo.PhysicalSize.Width * 0.72)
+                objPage.Height = XUnit.FromPoint(objPageInfo.PhysicalSize.Height * 0.72)
+                Using objStream As New MemoryStream
+                    objPageInfo.Image.Save(objStream, Imaging.ImageFormat.Png)
+                    objStream.Position = 0
+                    Using objGraphics As XGraphics = XGraphics.FromPdfPage(objPage), objImage As XImage = XImage.FromStream(objStream)
+                        objGraphics.DrawImage(objImage, 0, 0, objPage.Width.Point, objPage.Height.Point)
+                    End Using
+                End Using
+            Next
+            objPdf.Save(Path.Combine(gobjCommDB.mstrCSV_Write_Path, gobjCommDB.mstrCSV_Write_Name))
+        End Using
+
+    End Sub
+
+    Private Sub PrintDocument1_BeginPrint(sender As Object, e As PrintEventArgs) Handles PrintDocument1.BeginPrint
+        mintRow = 0
+        mintPage = 0
+    End Sub
+
+    ''' <summary>
+    ''' One page: title, date and page number, the store, header A's 8 names, then the rows of that
+    ''' store that fit. A new store always starts a new page.
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        Dim fntTitle As New Font("MS Gothic", 16, FontStyle.Bold)
+        Dim fntBody As New Font("MS Gothic", 9)
+        Dim sfRight As New StringFormat With {.Alignment = StringAlignment.Far}
+        Dim sfCenter As New StringFormat With {.Alignment = StringAlignment.Center}
+        ' Column widths in hundredths of an inch, and which columns are numbers.
+        Dim intWidth() As Integer = {70, 210, 50, 120, 250, 110, 80, 80}
+        Dim blnNumber() As Boolean = {True, False, True, True, False, False, True, True}
+        Dim strColumn() As String = {"SIIRE", "SIIRE_NM", "BUMON", "JAN", "SYOHN_NM", "HINBAN", "UKIN", "KOSU"}
+        Dim strKosu As String = "#,##0" & If(gint数量少数桁 > 0, "." & New String("0"c, gint数量少数桁), "")
+        Dim intTenpo As Integer = gdtbMain.Rows(mintRow)("TENPO")
+        Dim sngY As Single = e.MarginBounds.Top
+        Dim sngLine As Single = fntBody.GetHeight(e.Graphics) + 4
+
+        mintPage = mintPage + 1
+
+        e.Graphics.DrawString(gHeaderTitle, fntTitle, Brushes.Black, e.MarginBounds.Left + e.MarginBounds.Width / 2, sngY, sfCenter)
+        e.Graphics.DrawString(Format(Now, "yyyy/MM/dd") & "   " & mintPage & " 頁", fntBody, Brushes.Black, e.MarginBounds.Right, sngY, sfRight)
+        sngY = sngY + 40
+
+        e.Graphics.DrawString(gudt帳票ヘッダー項目Data(3).mstrHeaderNm1 & " : " & intTenpo & "  " & gfncGetTenpoNm(intTenpo), fntBody, Brushes.Black, e.MarginBounds.Left, sngY)
+        sngY = sngY + sngLine * 1.5F
+
+        With gudt帳票ヘッダー項目Data(1)
+            Call subDrawLine(e.Graphics, fntBody, sngY, intWidth, blnNumber,
+                {.mstrHeaderNm1, .mstrHeaderNm2, .mstrHeaderNm3, .mstrHeaderNm4, .mstrHeaderNm5, .mstrHeaderNm6, .mstrHeaderNm7, .mstrHeaderNm8}, e.MarginBounds.Left)
+        End With
+        sngY = sngY + sngLine
+        e.Graphics.DrawLine(Pens.Black, e.MarginBounds.Left, sngY - 2, e.MarginBounds.Right, sngY - 2)
+
+        Do While mintRow < gdtbMain.Rows.Count AndAlso sngY + sngLine <= e.MarginBounds.Bottom
+            Dim dr As DataRow = gdtbMain.Rows(mintRow)
+            If dr("TENPO") <> intTenpo Then Exit Do
+            Call subDrawLine(e.Graphics, fntBody, sngY, intWidth, blnNumber,
+                {dr("SIIRE").ToString(), dr("SIIRE_NM").ToString(), dr("BUMON").ToString(), dr("JAN").ToString(), dr("SYOHN_NM").ToString(),
+                 dr("HINBAN").ToString(), Format(dr("UKIN"), "#,##0"), Format(dr("KOSU"), strKosu)}, e.MarginBounds.Left)
+            sngY = sngY + sngLine
+            mintRow = mintRow + 1
+        Loop
+
+        e.HasMorePages = mintRow < gdtbMain.Rows.Count
+
+    End Sub
+
+    Private Sub subDrawLine(ByVal g As Graphics, ByVal fnt As Font, ByVal sngY As Single, ByVal intWidth() As Integer,
+                            ByVal blnNumber() As Boolean, ByVal strText() As String, ByVal sngX As Single)
+        Dim sfRight As New StringFormat With {.Alignment = StringAlignment.Far}
+
+        For i As Integer = 0 To strText.Length - 1
+            If blnNumber(i) Then
+                g.DrawString(strText(i), fnt, Brushes.Black, New RectangleF(sngX, sngY, intWidth(i) - 8, fnt.Height + 2), sfRight)
+            Else
+                g.DrawString(strText(i), fnt, Brushes.Black, New RectangleF(sngX, sngY, intWidth(i) - 8, fnt.Height + 2))
+            End If
+            sngX = sngX + intWidth(i)
+        Next
+
+    End Sub
+
+End Class
