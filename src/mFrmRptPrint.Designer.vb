@@ -21,34 +21,34 @@ Partial Class mFrmRptPrint
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument()
-        Me.PrintPreviewControl1 = New System.Windows.Forms.PrintPreviewControl()
+        Me.PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog()
         Me.SuspendLayout()
         '
         'PrintDocument1
         '
-        Me.PrintDocument1.DefaultPageSettings.Landscape = True
+        Me.PrintDocument1.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(50, 50, 50, 50)
         '
-        'PrintPreviewControl1
+        'PrintPreviewDialog1
         '
-        Me.PrintPreviewControl1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.PrintPreviewControl1.Name = "PrintPreviewControl1"
-        Me.PrintPreviewControl1.Zoom = 0.8R
+        Me.PrintPreviewDialog1.ClientSize = New System.Drawing.Size(900, 760)
+        Me.PrintPreviewDialog1.Name = "PrintPreviewDialog1"
+        Me.PrintPreviewDialog1.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.PrintPreviewDialog1.Text = "発注集計表"
         '
         'mFrmRptPrint
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1000, 760)
-        Me.Controls.Add(Me.PrintPreviewControl1)
-        Me.KeyPreview = True
+        Me.ClientSize = New System.Drawing.Size(104, 19)
+        Me.ControlBox = False
+        Me.ShowInTaskbar = False
         Me.Name = "mFrmRptPrint"
         Me.ShowIcon = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "印刷プレビュー (PageUp/PageDown: ページ  Esc: 閉じる)"
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
-    Friend WithEvents PrintPreviewControl1 As System.Windows.Forms.PrintPreviewControl
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
 
 End Class

@@ -26,7 +26,9 @@ Partial Public Class mFrmRptPrint
 
         Select Case gintPrintType
             Case PrintType.PRINT '画面表示
-                PrintPreviewControl1.Document = PrintDocument1
+                PrintPreviewDialog1.Document = PrintDocument1
+                PrintPreviewDialog1.ShowDialog()
+                Me.DialogResult = DialogResult.OK
 
             Case PrintType.DIRECT_PRINT '即印字
                 If Len(Trim(gstrPrinterNm)) > 0 Then
@@ -34,24 +36,11 @@ Partial Public Class mFrmRptPrint
                 End If
                 PrintDocument1.PrintController = New StandardPrintController
                 PrintDocument1.Print()
-                Me.Close()
+                Me.DialogResult = DialogResult.OK
 
             Case PrintType.PDF 'ＰＤＦ作成
                 Call subWritePdf()
-                Me.Close()
-        End Select
-
-    End Sub
-
-    Private Sub mFrmRptPrint_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-
-        Select Case e.KeyCode
-            Case Keys.PageDown
-                PrintPreviewControl1.StartPage = PrintPreviewControl1.StartPage + 1
-            Case Keys.PageUp
-                PrintPreviewControl1.StartPage = Math.Max(PrintPreviewControl1.StartPage - 1, 0)
-            Case Keys.Escape
-                Me.Close()
+                Me.DialogResult = DialogResult.OK
         End Select
 
     End Sub
@@ -96,10 +85,8 @@ Partial Public Class mFrmRptPrint
     Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim fntTitle As New Font("MS Gothic", 16, FontStyle.Bold)
         Dim fntBody As New Font("MS Gothic", 9)
-        Dim sfRight As New StringFormat With {.Alignment = StringAlignment.Far}
-        Dim sfCenter As New StringFormat With {.Alignment = StringAlignment.Center}
         ' Column widths in hundredths of an inch, and which columns are numbers.
-        Dim intWidth() As Integer = {70, 210, 50, 120, 250, 110, 80, 80}
+        Dim intWidth() As Integer = {60, 140, 45, 125, 155, 80, 60, 60}
         Dim blnNumber() As Boolean = {True, False, True, True, False, False, True, True}
         Dim strColumn() As String = {"SIIRE", "SIIRE_NM", "BUMON", "JAN", "SYOHN_NM", "HINBAN", "UKIN", "KOSU"}
         Dim strKosu As String = "#,##0" & If(gint数量少数桁 > 0, "." & New String("0"c, gint数量少数桁), "")
@@ -109,8 +96,8 @@ Partial Public Class mFrmRptPrint
 
         mintPage = mintPage + 1
 
-        e.Graphics.DrawString(gHeaderTitle, fntTitle, Brushes.Black, e.MarginBounds.Left + e.MarginBounds.Width / 2, sngY, sfCenter)
-        e.Graphics.DrawString(Format(Now, "yyyy/MM/dd") & "   " & mintPage & " 頁", fntBody, Brushes.Black, e.MarginBounds.Right, sngY, sfRight)
+        e.Graphics.DrawString(gHeaderTitle, fntTitle, Brushes.Black, e.MarginBounds.Left + (e.MarginBounds.Width - e.Graphics.MeasureString(gHeaderTitle, fntTitle).Width) / 2, sngY)
+        Call subDrawRight(e.Graphics, fntBody, Format(Now, "yyyy/MM/dd") & "   " & mintPage & " 頁", e.MarginBounds.Right, sngY)
         sngY = sngY + 40
 
         e.Graphics.DrawString(gudt帳票ヘッダー項目Data(3).mstrHeaderNm1 & " : " & intTenpo & "  " & gfncGetTenpoNm(intTenpo), fntBody, Brushes.Black, e.MarginBounds.Left, sngY)
@@ -139,17 +126,21 @@ Partial Public Class mFrmRptPrint
 
     Private Sub subDrawLine(ByVal g As Graphics, ByVal fnt As Font, ByVal sngY As Single, ByVal intWidth() As Integer,
                             ByVal blnNumber() As Boolean, ByVal strText() As String, ByVal sngX As Single)
-        Dim sfRight As New StringFormat With {.Alignment = StringAlignment.Far}
 
         For i As Integer = 0 To strText.Length - 1
             If blnNumber(i) Then
-                g.DrawString(strText(i), fnt, Brushes.Black, New RectangleF(sngX, sngY, intWidth(i) - 8, fnt.Height + 2), sfRight)
+                Call subDrawRight(g, fnt, strText(i), sngX + intWidth(i) - 8, sngY)
             Else
-                g.DrawString(strText(i), fnt, Brushes.Black, New RectangleF(sngX, sngY, intWidth(i) - 8, fnt.Height + 2))
+                g.DrawString(strText(i), fnt, Brushes.Black, sngX, sngY)
             End If
             sngX = sngX + intWidth(i)
         Next
 
+    End Sub
+
+    ' Drawn at a point: the printer path under Mono leaves out text drawn with a StringFormat.
+    Private Sub subDrawRight(ByVal g As Graphics, ByVal fnt As Font, ByVal strText As String, ByVal sngRight As Single, ByVal sngY As Single)
+        g.DrawString(strText, fnt, Brushes.Black, sngRight - g.MeasureString(strText, fnt).Width, sngY)
     End Sub
 
 End Class

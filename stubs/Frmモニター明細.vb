@@ -1,4 +1,4 @@
-' Stand-in for the suite's monitor form Frmモニター明細: shown, it reads the order lines of table
+' Stand-in for the suite's monitor form Frmモニター明細: each time it is shown, it reads the order lines of table
 ' gintTABLE (33 = hacyu) on PostgreSQL into gdtbOutTableM and closes itself.
 Imports System.Data.OracleClient
 
@@ -39,7 +39,12 @@ Namespace Frmモニター明細
             gPara取得M = New Para取得(mstrColumn.Length - 1) {}
         End Sub
 
-        Private Sub mFrmモニター明細_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' The form is shown again for each search, and Shown comes only the first time.
+        Private Sub mFrmモニター明細_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+            If Me.Visible Then Me.BeginInvoke(New MethodInvoker(AddressOf subGet明細))
+        End Sub
+
+        Private Sub subGet明細()
             Dim strColumns As New List(Of String)
             Dim strWhere As New List(Of String)
             Dim objPara As New List(Of Object)
@@ -63,7 +68,8 @@ Namespace Frmモニター明細
                     If(strWhere.Count > 0, " WHERE " & String.Join(" AND ", strWhere), "") &
                     If(intRank.Count > 0, " ORDER BY " & String.Join(", ", intRank.Values), ""), objPara.ToArray())
             End If
-            Me.Close()
+            ' Ends the modal loop; Mono ignores Close while another modal form is the active one.
+            Me.DialogResult = DialogResult.OK
         End Sub
 
     End Class
