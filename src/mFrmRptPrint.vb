@@ -88,7 +88,6 @@ Partial Public Class mFrmRptPrint
         ' Column widths in hundredths of an inch, and which columns are numbers.
         Dim intWidth() As Integer = {60, 140, 45, 125, 155, 80, 60, 60}
         Dim blnNumber() As Boolean = {True, False, True, True, False, False, True, True}
-        Dim strColumn() As String = {"SIIRE", "SIIRE_NM", "BUMON", "JAN", "SYOHN_NM", "HINBAN", "UKIN", "KOSU"}
         Dim strKosu As String = "#,##0" & If(gint数量少数桁 > 0, "." & New String("0"c, gint数量少数桁), "")
         Dim intTenpo As Integer = gdtbMain.Rows(mintRow)("TENPO")
         Dim sngY As Single = e.MarginBounds.Top
