@@ -34,8 +34,7 @@ Partial Public Class mFrmRptPrint
                 If Len(Trim(gstrPrinterNm)) > 0 Then
                     PrintDocument1.PrinterSettings.PrinterName = gstrPrinterNm
                 End If
-                PrintDocument1.PrintController = New StandardPrintController
-                PrintDocument1.Print()
+                Call subPrintPages()
                 Me.DialogResult = DialogResult.OK
 
             Case PrintType.PDF 'ＰＤＦ作成
@@ -46,16 +45,46 @@ Partial Public Class mFrmRptPrint
     End Sub
 
     ''' <summary>
-    ''' The pages are drawn through a PreviewPrintController and each is added to the PDF as an image.
+    ''' The pages drawn once through a PreviewPrintController, as images.
     ''' </summary>
-    Private Sub subWritePdf()
+    Private Function fncGetPages() As PreviewPageInfo()
         Dim objController As New PreviewPrintController
 
         PrintDocument1.PrintController = objController
         PrintDocument1.Print()
+        Return objController.GetPreviewPageInfo()
+
+    End Function
+
+    ''' <summary>
+    ''' The page images are printed, each filling the printed page, on the printer PrintDocument1 is set to.
+    ''' Under Mono a printer page places text in points but lines and images in hundredths of an inch,
+    ''' so the pages are not drawn on the printer itself.
+    ''' </summary>
+    Private Sub subPrintPages()
+        Dim objPages() As PreviewPageInfo = fncGetPages()
+        Dim intPage As Integer = 0
+
+        Using objDocument As New PrintDocument
+            objDocument.PrinterSettings = PrintDocument1.PrinterSettings
+            objDocument.PrintController = New StandardPrintController
+            AddHandler objDocument.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                                  e.Graphics.DrawImage(objPages(intPage).Image, e.PageBounds)
+                                                  intPage = intPage + 1
+                                                  e.HasMorePages = intPage < objPages.Length
+                                              End Sub
+            objDocument.Print()
+        End Using
+
+    End Sub
+
+    ''' <summary>
+    ''' Each page image is added to the PDF.
+    ''' </summary>
+    Private Sub subWritePdf()
 
         Using objPdf As New PdfDocument
-            For Each objPageInfo As PreviewPageInfo In objController.GetPreviewPageInfo()
+            For Each objPageInfo As PreviewPageInfo In fncGetPages()
                 Dim objPage As PdfPage = objPdf.AddPage()
                 ' PhysicalSize is in hundredths of an inch, the PDF page in points.
                 objPage.Width = XUnit.FromPoint(objPageInfo.PhysicalSize.Width * 0.72)
