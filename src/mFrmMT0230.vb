@@ -1103,6 +1103,15 @@ Partial Public Class mFrmMT0230
                 gItemData.intBumon = .mudtSYOHN(0).mintBUMON
                 gItemData.strSiireNm = gfncGetSiireNm(gItemData.intSiire)
                 gItemData.strSyohnNm = .mudtSYOHN(0).mstrNM
+            Else
+                ' A product missing from the master keeps the source row's JAN, with no supplier,
+                ' department or names, so it is not added to the previous row's product.
+                gItemData.intSiire = 0
+                gItemData.lngJan = dr("JAN")
+                gItemData.strHinban = ""
+                gItemData.intBumon = 0
+                gItemData.strSiireNm = ""
+                gItemData.strSyohnNm = ""
             End If
 
         End With

@@ -8,6 +8,12 @@ Public Class SummaryTests
                                            "2 100 10 4901234567890 100 1", "2 200 20 4909999999999 1200 10"}, Summary(frm))
                              Assert.Equal({"本店", "山田食品", "りんごジュース", "RJ-1"},
                                           {gdtbMain.Rows(0)("TENPO_NM"), gdtbMain.Rows(0)("SIIRE_NM"), gdtbMain.Rows(0)("SYOHN_NM"), gdtbMain.Rows(0)("HINBAN")})
+
+                             ' A product missing from the master gets a row of its own, not the previous product's.
+                             Exec("INSERT INTO hacyu (hdate, ndate, denno, tenpo, bumon, siire, jan, tokubai, kosu, ukin) VALUES (@p0, @p0, 1004, 1, 30, 300, 4909000000000, 0, 4, 400)", TestToday)
+                             Assert.Equal({"1 0 0 4909000000000 400 4", "1 100 10 4901234567890 500 5", "1 200 10 4901234567891 750 5",
+                                           "2 100 10 4901234567890 100 1", "2 200 20 4909999999999 1200 10"}, Summary(frm))
+                             Assert.Equal({"本店", "", ""}, {gdtbMain.Rows(0)("TENPO_NM"), gdtbMain.Rows(0)("SIIRE_NM"), gdtbMain.Rows(0)("SYOHN_NM")})
                          End Sub)
     End Sub
 
