@@ -21,7 +21,7 @@ Partial Class mFrmMT0230
     Private Sub InitializeComponent()
         Me.SuspendLayout()
         '
-        'mFrmMT0213A
+        'mFrmMT0230
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -33,7 +33,7 @@ Partial Class mFrmMT0230
         Me.KeyPreview = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "mFrmMT0213A"
+        Me.Name = "mFrmMT0230"
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
