@@ -460,13 +460,13 @@ Partial Public Class mFrmMT0230
             ' The defaults are written into the shared arrays after subCommand_処理 and before
             ' ShowDialog, so the dialog opens with them. The date is today as a yyyyMMdd number,
             ' used for both From and To.
-            .gudt項目Data(3).mlngInitFrom = Format(Now, "yyyyMMdd")
-            .gudt項目Data(3).mlngInitTo = Format(Now, "yyyyMMdd")
-            .gudtチェックボックス項目Data(1).mblnchkNm1_Chk = True
-            .gudtチェックボックス項目Data(1).mblnchkNm2_Chk = True
-            .gudtチェックボックス項目Data(1).mblnchkNm3_Chk = True
-            .gudtラジオボックス項目Data(1).mblnchkNm1_Chk = True
-            .gudtラジオボックス項目Data(3).mblnchkNm1_Chk = True
+            .gudt項目Data(C_日付).mlngInitFrom = Format(Now, "yyyyMMdd")
+            .gudt項目Data(C_日付).mlngInitTo = Format(Now, "yyyyMMdd")
+            .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = True
+            .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = True
+            .gudtチェックボックス項目Data(C_チェック1).mblnchkNm3_Chk = True
+            .gudtラジオボックス項目Data(C_ラジオ1).mblnchkNm1_Chk = True
+            .gudtラジオボックス項目Data(C_ラジオ3).mblnchkNm1_Chk = True
             .gblnSNAME_Home_get = True
             ' ShowDialog blocks until the range dialog closes. This form then closes, which ends
             ' the program through FormClosed.
@@ -731,97 +731,97 @@ Partial Public Class mFrmMT0230
         Call sub各項目定義変換処理(strTemp, 0)
 
         strTemp = Split(mXml画面定義.Xml店舗, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 1)
+        Call sub各項目定義変換処理(strTemp, C_店舗)
 
         strTemp = Split(mXml画面定義.Xml年月, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 2)
+        Call sub各項目定義変換処理(strTemp, C_年月)
 
         strTemp = Split(mXml画面定義.Xml日付, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 3)
+        Call sub各項目定義変換処理(strTemp, C_日付)
 
         strTemp = Split(mXml画面定義.Xml大分類, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 4)
+        Call sub各項目定義変換処理(strTemp, C_大分)
 
         strTemp = Split(mXml画面定義.Xml分類, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 5)
+        Call sub各項目定義変換処理(strTemp, C_分類)
 
         strTemp = Split(mXml画面定義.Xml部門, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 6)
+        Call sub各項目定義変換処理(strTemp, C_部門)
 
         strTemp = Split(mXml画面定義.Xml仕入先, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 7)
+        Call sub各項目定義変換処理(strTemp, C_仕入先)
 
         strTemp = Split(mXml画面定義.Xmlメーカー, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 8)
+        Call sub各項目定義変換処理(strTemp, C_メーカー)
 
         strTemp = Split(mXml画面定義.Xml商品, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 9)
+        Call sub各項目定義変換処理(strTemp, C_商品)
 
         strTemp = Split(mXml画面定義.Xml得意先, ",")   'データを「,」単位に分割する
-        Call sub各項目定義変換処理(strTemp, 10)
+        Call sub各項目定義変換処理(strTemp, C_得意先)
 
         strTemp = Split(mXml画面定義.Xml担当者, ",")   'データを「,」単位に分割6
-        Call sub各項目定義変換処理(strTemp, 11)
+        Call sub各項目定義変換処理(strTemp, C_担当者)
 
         strTemp = Split(mXml画面定義.Xmlクラス, ",")   'データを「,」単位に分割6
-        Call sub各項目定義変換処理(strTemp, 12)
+        Call sub各項目定義変換処理(strTemp, C_クラス)
 
         strTemp = Split(mXml画面定義.Xml委託, ",")   'データを「,」単位に分割6
-        Call sub各項目定義変換処理(strTemp, 13)
+        Call sub各項目定義変換処理(strTemp, C_委託)
 
         strTemp = Split(mXml画面定義.Xmlレポート, ",")   'データを「,」単位に分割6
-        Call sub各項目定義変換処理(strTemp, 14)
+        Call sub各項目定義変換処理(strTemp, C_レポート)
 
         strTemp = Split(mXml画面定義.Xmlレジ, ",")   'データを「,」単位に分割7
-        Call sub各項目定義変換処理(strTemp, 15)
+        Call sub各項目定義変換処理(strTemp, C_レジ)
 
         strTemp = Split(mXml画面定義.Xml品番, ",")   'データを「,」単位に分割7
-        Call sub各項目定義変換処理(strTemp, 16)
+        Call sub各項目定義変換処理(strTemp, C_品番)
 
         strTemp = Split(mXml画面定義.Xmlカラー, ",")   'データを「,」単位に分割7
-        Call sub各項目定義変換処理(strTemp, 17)
+        Call sub各項目定義変換処理(strTemp, C_カラー)
 
         strTemp = Split(mXml画面定義.Xmlサイズ, ",")   'データを「,」単位に分割7
-        Call sub各項目定義変換処理(strTemp, 18)
+        Call sub各項目定義変換処理(strTemp, C_サイズ)
 
         strTemp = Split(mXml画面定義.Xml季節, ",")   'データを「,」単位に分割7
-        Call sub各項目定義変換処理(strTemp, 19)
+        Call sub各項目定義変換処理(strTemp, C_季節)
 
         strTemp = Split(mXml画面定義.Xml年月日, ",")   'データを「,」単位に分割7
-        Call sub各項目定義変換処理(strTemp, 20)
+        Call sub各項目定義変換処理(strTemp, C_年月日)
 
         strTemp = Split(mXml画面定義.Xml年月日２, ",")   'データを「,」単位に分割8
-        Call sub各項目定義変換処理(strTemp, 21)
+        Call sub各項目定義変換処理(strTemp, C_年月日２)
 
         strTemp = Split(mXml画面定義.Xml年月日３, ",")   'データを「,」単位に分割8
-        Call sub各項目定義変換処理(strTemp, 22)
+        Call sub各項目定義変換処理(strTemp, C_年月日３)
 
         strTemp = Split(mXml画面定義.Xml年月日４, ",")   'データを「,」単位に分割8
-        Call sub各項目定義変換処理(strTemp, 23)
+        Call sub各項目定義変換処理(strTemp, C_年月日４)
 
         strTemp = Split(mXml画面定義.Xmlチェック1, ",")
-        Call subチェックボックス定義変換処理(strTemp, 1)
+        Call subチェックボックス定義変換処理(strTemp, C_チェック1)
 
         strTemp = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(strTemp, 2)
+        Call subチェックボックス定義変換処理(strTemp, C_チェック2)
 
         strTemp = Split(mXml画面定義.Xmlラジオ1, ",")
-        Call subラジオボックス定義変換処理(strTemp, 1)
+        Call subラジオボックス定義変換処理(strTemp, C_ラジオ1)
 
         strTemp = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(strTemp, 2)
+        Call subラジオボックス定義変換処理(strTemp, C_ラジオ2)
 
         strTemp = Split(mXml画面定義.Xmlラジオ3, ",")
-        Call subラジオボックス定義変換処理(strTemp, 3)
+        Call subラジオボックス定義変換処理(strTemp, C_ラジオ3)
 
         strTemp = Split(mXml画面定義.Xml帳票ヘッダーA, ",")   'データを「,」単位に分割する
-        Call sub帳票ヘッダー項目定義変換処理(strTemp, 1)
+        Call sub帳票ヘッダー項目定義変換処理(strTemp, C_ヘッダー1)
         strTemp = Split(mXml画面定義.Xml帳票ヘッダーB, ",")   'データを「,」単位に分割する
-        Call sub帳票ヘッダー項目定義変換処理(strTemp, 2)
+        Call sub帳票ヘッダー項目定義変換処理(strTemp, C_ヘッダー2)
         strTemp = Split(mXml画面定義.Xml帳票ヘッダーC, ",")   'データを「,」単位に分割する
-        Call sub帳票ヘッダー項目定義変換処理(strTemp, 3)
+        Call sub帳票ヘッダー項目定義変換処理(strTemp, C_ヘッダー3)
         strTemp = Split(mXml画面定義.Xml帳票ヘッダーD, ",")   'データを「,」単位に分割する
-        Call sub帳票ヘッダー項目定義変換処理(strTemp, 4)
+        Call sub帳票ヘッダー項目定義変換処理(strTemp, C_ヘッダー4)
 
         'プリンタ名記憶
         gstrPrinterNm = mXml画面定義.Xmlプリンター
@@ -974,7 +974,7 @@ Partial Public Class mFrmMT0230
             End If
             ' Index 16 is the 品番 line. Its default From is blank and its default To is a run of
             ' letters, so it is kept as text; converting either to Long would throw.
-            If intI = 16 Then '品番では「初期値」に文字列が入る場合がある
+            If intI = C_品番 Then '品番では「初期値」に文字列が入る場合がある
                 .mstrInitFrom = strData(13)
                 .mstrInitTo = strData(14).Trim()
             Else
@@ -1200,7 +1200,7 @@ Partial Public Class mFrmMT0230
         With gFrmモニター明細
             ' Store uses a nonzero flag test here, while several other items test for exactly 1. A
             ' flag value of 2 in the definition therefore behaves differently between items.
-            If gudt項目Data(1).mintFlag <> 0 Then
+            If gudt項目Data(C_店舗).mintFlag <> 0 Then
                 ' A processing store of 99999 means any store may be chosen, and the screen range
                 ' is used. Any other value pins the search to that one store, whatever was typed.
                 If gintIni処理店舗 = 99999 Then
@@ -1224,17 +1224,17 @@ Partial Public Class mFrmMT0230
             ' The slashes are removed so yyyy/MM/dd text becomes the yyyyMMdd number compared by
             ' the search. dTo is set only when a To box is in use.
             dFrom = Replace(gFrmプリント範囲.txt日付From.Text, "/", "")
-            If gudt項目Data(3).mintToTxtFlag = 1 Then
+            If gudt項目Data(C_日付).mintToTxtFlag = 1 Then
                 dTo = Replace(gFrmプリント範囲.txt日付To.Text, "/", "")
             End If
             '発注日付
-            If gudt項目Data(3).mintFlag = 1 Then
+            If gudt項目Data(C_日付).mintFlag = 1 Then
                 ' A full date range adds no date condition. Otherwise, with no To box, From is
                 ' used as both ends, which limits the search to a single day.
                 If dFrom = 0 And dTo >= 99999999 Then
                 Else
                     .gPara基本(1).blnWhereFlag = True
-                    If gudt項目Data(3).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_日付).mintToTxtFlag = 1 Then
                         .gPara基本(1).lngFrom = dFrom
                         .gPara基本(1).lngTo = dTo
                     Else
@@ -1245,11 +1245,11 @@ Partial Public Class mFrmMT0230
             End If
 
             '大分類
-            If gudt項目Data(4).mintFlag = 1 Then
+            If gudt項目Data(C_大分).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt大分類From.Text) = 0 And CLng(gFrmプリント範囲.txt大分類To.Text) >= 9999 Then
                 Else
                     .gPara基本(4).blnWhereFlag = True
-                    If gudt項目Data(4).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_大分).mintToTxtFlag = 1 Then
                         .gPara基本(4).lngFrom = CLng(gFrmプリント範囲.txt大分類From.Text)
                         .gPara基本(4).lngTo = CLng(gFrmプリント範囲.txt大分類To.Text)
                     Else
@@ -1260,11 +1260,11 @@ Partial Public Class mFrmMT0230
             End If
 
             '分類
-            If gudt項目Data(5).mintFlag = 1 Then
+            If gudt項目Data(C_分類).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt分類From.Text) = 0 And CLng(gFrmプリント範囲.txt分類To.Text) >= 9999 Then
                 Else
                     .gPara基本(5).blnWhereFlag = True
-                    If gudt項目Data(5).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_分類).mintToTxtFlag = 1 Then
                         .gPara基本(5).lngFrom = CLng(gFrmプリント範囲.txt分類From.Text)
                         .gPara基本(5).lngTo = CLng(gFrmプリント範囲.txt分類To.Text)
                     Else
@@ -1275,11 +1275,11 @@ Partial Public Class mFrmMT0230
             End If
 
             '部門
-            If gudt項目Data(6).mintFlag <> 0 Then
+            If gudt項目Data(C_部門).mintFlag <> 0 Then
                 If CLng(gFrmプリント範囲.txt部門From.Text) = 0 And CLng(gFrmプリント範囲.txt部門To.Text) >= 9999 Then
                 Else
                     .gPara基本(6).blnWhereFlag = True
-                    If gudt項目Data(6).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_部門).mintToTxtFlag = 1 Then
                         .gPara基本(6).lngFrom = CLng(gFrmプリント範囲.txt部門From.Text)
                         .gPara基本(6).lngTo = CLng(gFrmプリント範囲.txt部門To.Text)
                     Else
@@ -1290,11 +1290,11 @@ Partial Public Class mFrmMT0230
             End If
 
             '仕入先
-            If gudt項目Data(7).mintFlag <> 0 Then
+            If gudt項目Data(C_仕入先).mintFlag <> 0 Then
                 If CLng(gFrmプリント範囲.txt仕入先From.Text) = 0 And CLng(gFrmプリント範囲.txt仕入先To.Text) >= 999999 Then
                 Else
                     .gPara基本(7).blnWhereFlag = True
-                    If gudt項目Data(7).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_仕入先).mintToTxtFlag = 1 Then
                         .gPara基本(7).lngFrom = CLng(gFrmプリント範囲.txt仕入先From.Text)
                         .gPara基本(7).lngTo = CLng(gFrmプリント範囲.txt仕入先To.Text)
                     Else
@@ -1305,11 +1305,11 @@ Partial Public Class mFrmMT0230
             End If
 
             'メーカー
-            If gudt項目Data(8).mintFlag <> 0 Then
+            If gudt項目Data(C_メーカー).mintFlag <> 0 Then
                 If CLng(gFrmプリント範囲.txtメーカーFrom.Text) = 0 And CLng(gFrmプリント範囲.txtメーカーTo.Text) >= 999999999 Then
                 Else
                     .gPara基本(8).blnWhereFlag = True
-                    If gudt項目Data(8).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_メーカー).mintToTxtFlag = 1 Then
                         .gPara基本(8).lngFrom = CLng(gFrmプリント範囲.txtメーカーFrom.Text)
                         .gPara基本(8).lngTo = CLng(gFrmプリント範囲.txtメーカーTo.Text)
                     Else
@@ -1320,11 +1320,11 @@ Partial Public Class mFrmMT0230
             End If
 
             'クラス
-            If gudt項目Data(12).mintFlag = 1 Then
+            If gudt項目Data(C_クラス).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtクラスFrom.Text) = 0 And CLng(gFrmプリント範囲.txtクラスTo.Text) >= 9999 Then
                 Else
                     .gPara基本(9).blnWhereFlag = True
-                    If gudt項目Data(12).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_クラス).mintToTxtFlag = 1 Then
                         .gPara基本(9).lngFrom = CLng(gFrmプリント範囲.txtクラスFrom.Text)
                         .gPara基本(9).lngTo = CLng(gFrmプリント範囲.txtクラスTo.Text)
                     Else
@@ -1335,11 +1335,11 @@ Partial Public Class mFrmMT0230
             End If
 
             '商品
-            If gudt項目Data(9).mintFlag <> 0 Then
+            If gudt項目Data(C_商品).mintFlag <> 0 Then
                 If CLng(gFrmプリント範囲.txt商品From.Text) = 0 And CLng(gFrmプリント範囲.txt商品To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(10).blnWhereFlag = True
-                    If gudt項目Data(9).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_商品).mintToTxtFlag = 1 Then
                         .gPara基本(10).lngFrom = CLng(gFrmプリント範囲.txt商品From.Text)
                         .gPara基本(10).lngTo = CLng(gFrmプリント範囲.txt商品To.Text)
                     Else
@@ -1350,11 +1350,11 @@ Partial Public Class mFrmMT0230
             End If
 
             '担当者
-            If gudt項目Data(11).mintFlag = 1 Then
+            If gudt項目Data(C_担当者).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt担当者From.Text) = 0 And CLng(gFrmプリント範囲.txt担当者To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(11).blnWhereFlag = True
-                    If gudt項目Data(11).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_担当者).mintToTxtFlag = 1 Then
                         .gPara基本(11).lngFrom = CLng(gFrmプリント範囲.txt担当者From.Text)
                         .gPara基本(11).lngTo = CLng(gFrmプリント範囲.txt担当者To.Text)
                     Else
@@ -1365,11 +1365,11 @@ Partial Public Class mFrmMT0230
             End If
 
             '得意先
-            If gudt項目Data(10).mintFlag = 1 Then
+            If gudt項目Data(C_得意先).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt得意先From.Text) = 0 And CLng(gFrmプリント範囲.txt得意先To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(12).blnWhereFlag = True
-                    If gudt項目Data(10).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_得意先).mintToTxtFlag = 1 Then
                         .gPara基本(12).lngFrom = CLng(gFrmプリント範囲.txt得意先From.Text)
                         .gPara基本(12).lngTo = CLng(gFrmプリント範囲.txt得意先To.Text)
                     Else
@@ -1380,12 +1380,12 @@ Partial Public Class mFrmMT0230
             End If
 
             '委託区分
-            If gudt項目Data(13).mintFlag = 1 Then
+            If gudt項目Data(C_委託).mintFlag = 1 Then
                 ' This test uses equality with 999999999, not >=, unlike the other items.
                 If CLng(gFrmプリント範囲.txt委託From.Text) = 0 And CLng(gFrmプリント範囲.txt委託To.Text) = 999999999 Then
                 Else
                     .gPara基本(21).blnWhereFlag = True
-                    If gudt項目Data(13).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_委託).mintToTxtFlag = 1 Then
                         .gPara基本(21).lngFrom = CLng(gFrmプリント範囲.txt委託From.Text)
                         .gPara基本(21).lngTo = CLng(gFrmプリント範囲.txt委託To.Text)
                     Else
@@ -1396,11 +1396,11 @@ Partial Public Class mFrmMT0230
             End If
 
             'レポート
-            If gudt項目Data(14).mintFlag = 1 Then
+            If gudt項目Data(C_レポート).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtレポートFrom.Text) = 0 And CLng(gFrmプリント範囲.txtレポートTo.Text) >= 9999 Then
                 Else
                     .gPara基本(20).blnWhereFlag = True
-                    If gudt項目Data(14).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_レポート).mintToTxtFlag = 1 Then
                         .gPara基本(20).lngFrom = CLng(gFrmプリント範囲.txtレポートFrom.Text)
                         .gPara基本(20).lngTo = CLng(gFrmプリント範囲.txtレポートTo.Text)
                     Else
@@ -1412,14 +1412,14 @@ Partial Public Class mFrmMT0230
             ' The delivery date range follows the same rules as the order date above. It goes to
             ' index 26.
             dFrom = Replace(gFrmプリント範囲.txt年月日From.Text, "/", "")   'FROM
-            If gudt項目Data(20).mintToTxtFlag = 1 Then
+            If gudt項目Data(C_年月日).mintToTxtFlag = 1 Then
                 dTo = Replace(gFrmプリント範囲.txt年月日To.Text, "/", "")   'TO
             End If
-            If gudt項目Data(20).mintFlag = 1 Then
+            If gudt項目Data(C_年月日).mintFlag = 1 Then
                 If dFrom = 0 And dTo >= 99999999 Then
                 Else
                     .gPara基本(26).blnWhereFlag = True
-                    If gudt項目Data(20).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_年月日).mintToTxtFlag = 1 Then
                         .gPara基本(26).lngFrom = dFrom
                         .gPara基本(26).lngTo = dTo
                     Else
@@ -1451,7 +1451,7 @@ Partial Public Class mFrmMT0230
 
 
             '店舗コード
-            If gudt項目Data(1).mintFlag = 1 Then
+            If gudt項目Data(C_店舗).mintFlag = 1 Then
                 If gintIni処理店舗 = 99999 Then
                     ' The flag is cleared first so that a full store range leaves no store
                     ' condition.
@@ -1473,7 +1473,7 @@ Partial Public Class mFrmMT0230
             .gPara基本(1).blnWhereFlag = True
 
             '大分類
-            If gudt項目Data(4).mintFlag = 1 Then
+            If gudt項目Data(C_大分).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt大分類From.Text) = 0 And CLng(gFrmプリント範囲.txt大分類To.Text) >= 9999 Then
                 Else
                     .gPara基本(4).blnWhereFlag = True
@@ -1483,7 +1483,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '分類
-            If gudt項目Data(5).mintFlag = 1 Then
+            If gudt項目Data(C_分類).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt分類From.Text) = 0 And CLng(gFrmプリント範囲.txt分類To.Text) >= 9999 Then
                 Else
                     .gPara基本(5).blnWhereFlag = True
@@ -1493,7 +1493,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '部門
-            If gudt項目Data(6).mintFlag = 1 Then
+            If gudt項目Data(C_部門).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt部門From.Text) = 0 And CLng(gFrmプリント範囲.txt部門To.Text) >= 9999 Then
                 Else
                     .gPara基本(6).blnWhereFlag = True
@@ -1503,7 +1503,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '仕入先
-            If gudt項目Data(7).mintFlag = 1 Then
+            If gudt項目Data(C_仕入先).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt仕入先From.Text) = 0 And CLng(gFrmプリント範囲.txt仕入先To.Text) >= 999999 Then
                 Else
                     .gPara基本(7).blnWhereFlag = True
@@ -1513,7 +1513,7 @@ Partial Public Class mFrmMT0230
             End If
 
             'メーカー
-            If gudt項目Data(8).mintFlag = 1 Then
+            If gudt項目Data(C_メーカー).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtメーカーFrom.Text) = 0 And CLng(gFrmプリント範囲.txtメーカーTo.Text) >= 999999999 Then
                 Else
                     .gPara基本(8).blnWhereFlag = True
@@ -1523,7 +1523,7 @@ Partial Public Class mFrmMT0230
             End If
 
             'クラス
-            If gudt項目Data(12).mintFlag = 1 Then
+            If gudt項目Data(C_クラス).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtクラスFrom.Text) = 0 And CLng(gFrmプリント範囲.txtクラスTo.Text) >= 9999 Then
                 Else
                     .gPara基本(9).blnWhereFlag = True
@@ -1533,7 +1533,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '商品
-            If gudt項目Data(9).mintFlag = 1 Then
+            If gudt項目Data(C_商品).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt商品From.Text) = 0 And CLng(gFrmプリント範囲.txt商品To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(10).blnWhereFlag = True
@@ -1543,7 +1543,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '担当者
-            If gudt項目Data(11).mintFlag = 1 Then
+            If gudt項目Data(C_担当者).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt担当者From.Text) = 0 And CLng(gFrmプリント範囲.txt担当者To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(11).blnWhereFlag = True
@@ -1553,7 +1553,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '得意先
-            If gudt項目Data(10).mintFlag = 1 Then
+            If gudt項目Data(C_得意先).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt得意先From.Text) = 0 And CLng(gFrmプリント範囲.txt得意先To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(12).blnWhereFlag = True
@@ -1563,7 +1563,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '委託区分
-            If gudt項目Data(13).mintFlag = 1 Then
+            If gudt項目Data(C_委託).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt委託From.Text) = 0 And CLng(gFrmプリント範囲.txt委託To.Text) = 999999999 Then
                 Else
                     .gPara基本(19).blnWhereFlag = True
@@ -1573,7 +1573,7 @@ Partial Public Class mFrmMT0230
             End If
 
             'レポート
-            If gudt項目Data(14).mintFlag = 1 Then
+            If gudt項目Data(C_レポート).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtレポートFrom.Text) = 0 And CLng(gFrmプリント範囲.txtレポートTo.Text) >= 9999 Then
                 Else
                     .gPara基本(15).blnWhereFlag = True
@@ -1583,7 +1583,7 @@ Partial Public Class mFrmMT0230
             End If
 
             'レジ
-            If gudt項目Data(15).mintFlag = 1 Then
+            If gudt項目Data(C_レジ).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtレジFrom.Text) = 0 And CLng(gFrmプリント範囲.txtレジTo.Text) >= 9999 Then
                 Else
                     .gPara基本(20).blnWhereFlag = True
@@ -1607,7 +1607,7 @@ Partial Public Class mFrmMT0230
             .WindowState = FormWindowState.Minimized
 
             '店舗コード
-            If gudt項目Data(1).mintFlag = 1 Then
+            If gudt項目Data(C_店舗).mintFlag = 1 Then
                 If gintIni処理店舗 = 99999 Then
                     .gPara基本(3).blnWhereFlag = False
                     If CLng(gFrmプリント範囲.txt店舗From.Text) = 0 And CLng(gFrmプリント範囲.txt店舗To.Text) >= 99999 Then
@@ -1627,7 +1627,7 @@ Partial Public Class mFrmMT0230
             .gPara基本(1).blnWhereFlag = True
 
             '大分類
-            If gudt項目Data(4).mintFlag = 1 Then
+            If gudt項目Data(C_大分).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt大分類From.Text) = 0 And CLng(gFrmプリント範囲.txt大分類To.Text) >= 9999 Then
                 Else
                     .gPara基本(4).blnWhereFlag = True
@@ -1637,7 +1637,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '分類
-            If gudt項目Data(5).mintFlag = 1 Then
+            If gudt項目Data(C_分類).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt分類From.Text) = 0 And CLng(gFrmプリント範囲.txt分類To.Text) >= 9999 Then
                 Else
                     .gPara基本(5).blnWhereFlag = True
@@ -1647,7 +1647,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '部門
-            If gudt項目Data(6).mintFlag = 1 Then
+            If gudt項目Data(C_部門).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt部門From.Text) = 0 And CLng(gFrmプリント範囲.txt部門To.Text) >= 9999 Then
                 Else
                     .gPara基本(6).blnWhereFlag = True
@@ -1657,7 +1657,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '仕入先
-            If gudt項目Data(7).mintFlag = 1 Then
+            If gudt項目Data(C_仕入先).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt仕入先From.Text) = 0 And CLng(gFrmプリント範囲.txt仕入先To.Text) >= 999999 Then
                 Else
                     .gPara基本(7).blnWhereFlag = True
@@ -1667,7 +1667,7 @@ Partial Public Class mFrmMT0230
             End If
 
             'メーカー
-            If gudt項目Data(8).mintFlag = 1 Then
+            If gudt項目Data(C_メーカー).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtメーカーFrom.Text) = 0 And CLng(gFrmプリント範囲.txtメーカーTo.Text) >= 999999999 Then
                 Else
                     .gPara基本(8).blnWhereFlag = True
@@ -1677,7 +1677,7 @@ Partial Public Class mFrmMT0230
             End If
 
             'クラス
-            If gudt項目Data(12).mintFlag = 1 Then
+            If gudt項目Data(C_クラス).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtクラスFrom.Text) = 0 And CLng(gFrmプリント範囲.txtクラスTo.Text) >= 9999 Then
                 Else
                     .gPara基本(9).blnWhereFlag = True
@@ -1687,7 +1687,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '商品
-            If gudt項目Data(9).mintFlag = 1 Then
+            If gudt項目Data(C_商品).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt商品From.Text) = 0 And CLng(gFrmプリント範囲.txt商品To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(10).blnWhereFlag = True
@@ -1697,7 +1697,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '担当者
-            If gudt項目Data(11).mintFlag = 1 Then
+            If gudt項目Data(C_担当者).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt担当者From.Text) = 0 And CLng(gFrmプリント範囲.txt担当者To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(11).blnWhereFlag = True
@@ -1707,7 +1707,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '得意先
-            If gudt項目Data(10).mintFlag = 1 Then
+            If gudt項目Data(C_得意先).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt得意先From.Text) = 0 And CLng(gFrmプリント範囲.txt得意先To.Text) >= 9999999999999 Then
                 Else
                     .gPara基本(12).blnWhereFlag = True
@@ -1717,7 +1717,7 @@ Partial Public Class mFrmMT0230
             End If
 
             '委託区分
-            If gudt項目Data(13).mintFlag = 1 Then
+            If gudt項目Data(C_委託).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt委託From.Text) = 0 And CLng(gFrmプリント範囲.txt委託To.Text) = 999999999 Then
                 Else
                     .gPara基本(19).blnWhereFlag = True
@@ -1727,7 +1727,7 @@ Partial Public Class mFrmMT0230
             End If
 
             'レポート
-            If gudt項目Data(14).mintFlag = 1 Then
+            If gudt項目Data(C_レポート).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtレポートFrom.Text) = 0 And CLng(gFrmプリント範囲.txtレポートTo.Text) >= 9999 Then
                 Else
                     .gPara基本(15).blnWhereFlag = True
@@ -1737,7 +1737,7 @@ Partial Public Class mFrmMT0230
             End If
 
             'レジ
-            If gudt項目Data(15).mintFlag = 1 Then
+            If gudt項目Data(C_レジ).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtレジFrom.Text) = 0 And CLng(gFrmプリント範囲.txtレジTo.Text) >= 9999 Then
                 Else
                     .gPara基本(20).blnWhereFlag = True
@@ -1862,7 +1862,7 @@ Partial Public Class mFrmMT0230
         fncWriteCsvTitle = False
         ' Index 2 is 帳票ヘッダーB, the CSV header line. Only its first 10 names are written, one for
         ' each data column.
-        i = 2 'タイトル
+        i = C_ヘッダー2 'タイトル
         'ヘッダー行
         strData = strData & gudt帳票ヘッダー項目Data(i).mstrHeaderNm1 & ","
         strData = strData & gudt帳票ヘッダー項目Data(i).mstrHeaderNm2 & ","
@@ -2022,7 +2022,7 @@ Partial Public Class mFrmMT0230
             ' Focus goes to the first usable box. When the store is fixed by the ini, the store
             ' boxes are skipped and focus starts at the order date.
             If gintIni処理店舗 = 99999 Then
-                If .gudt項目Data(1).mintFlag = 1 Then
+                If .gudt項目Data(C_店舗).mintFlag = 1 Then
                     .txt店舗From.Focus()
                 Else
                     .txt年月日From.Focus()

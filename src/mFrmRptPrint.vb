@@ -128,10 +128,10 @@ Partial Public Class mFrmRptPrint
         Call subDrawRight(e.Graphics, fntBody, Format(Now, "yyyy/MM/dd") & "   " & mintPage & " 頁", e.MarginBounds.Right, sngY)
         sngY = sngY + 40
 
-        e.Graphics.DrawString(gudt帳票ヘッダー項目Data(3).mstrHeaderNm1 & " : " & intTenpo & "  " & gfncGetTenpoNm(intTenpo), fntBody, Brushes.Black, e.MarginBounds.Left, sngY)
+        e.Graphics.DrawString(gudt帳票ヘッダー項目Data(C_ヘッダー3).mstrHeaderNm1 & " : " & intTenpo & "  " & gfncGetTenpoNm(intTenpo), fntBody, Brushes.Black, e.MarginBounds.Left, sngY)
         sngY = sngY + sngLine * 1.5F
 
-        With gudt帳票ヘッダー項目Data(1)
+        With gudt帳票ヘッダー項目Data(C_ヘッダー1)
             Call subDrawLine(e.Graphics, fntBody, sngY, intWidth, blnNumber,
                 {.mstrHeaderNm1, .mstrHeaderNm2, .mstrHeaderNm3, .mstrHeaderNm4, .mstrHeaderNm5, .mstrHeaderNm6, .mstrHeaderNm7, .mstrHeaderNm8}, e.MarginBounds.Left)
         End With
