@@ -538,7 +538,7 @@ Partial Public Class mFrmMT0230
 
                 ' Search conditions go in after subPara_new has reset the parameters and before
                 ' the dialog is shown. gdtbOutTableM is read only after the dialog closes.
-                Call subMakeSearchCondition(1)
+                Call subMakeSearchCondition(SearchDataType.MONITOR)
                 Call .ShowDialog()
 
                 '一覧表の場合
@@ -1182,9 +1182,9 @@ Partial Public Class mFrmMT0230
 
         ' Only type 1 is used by this screen. Types 2 and 3 fill the 集計 forms instead.
         Select Case intSearchDataType
-            Case 1 : Call subMakeSearchConditionMonitor()
-            Case 2 : Call subMakeSearchConditionMeisai()
-            Case 3 : Call subMakeSearchConditionTotal()
+            Case SearchDataType.MONITOR : Call subMakeSearchConditionMonitor()
+            Case SearchDataType.MEISAI : Call subMakeSearchConditionMeisai()
+            Case SearchDataType.TOTAL : Call subMakeSearchConditionTotal()
         End Select
 
     End Sub
@@ -2087,19 +2087,19 @@ Partial Public Class mFrmMT0230
 
             Select Case e
                 ' The settings form is modal. The function keys are redrawn after it closes.
-                Case 17 'F5　設定
+                Case C_F設定 'F5　設定
                     frm設定 = New FrmMT0230_設定
                     Call frm設定.ShowDialog()
                     frm設定 = Nothing
                     Call .CntFP.cntsubFP_Disp(1)
-                Case 1 'F1 終了
+                Case C_F終了 'F1 終了
                     ' The dialog's 担当者 is copied back before closing, so FormClosed writes it to
                     ' Xml初期設定.
                     glngIni担当者 = .glngIni担当者
                     .Close()
                     Me.Close()
 
-                Case 5 'F5　画面表示
+                Case C_F印刷 'F5　画面表示
                     '印刷範囲チェック
                     If fncCheckCreatePrintData() = False Then
                         Exit Sub
@@ -2112,11 +2112,11 @@ Partial Public Class mFrmMT0230
 
                         ' gintPrintType is set before objRptPrint is shown: 1 for preview, 2 for
                         ' immediate print, 3 for PDF.
-                        gintPrintType = 1 '商品印字(一覧)
+                        gintPrintType = PrintType.PRINT '商品印字(一覧)
                         objRptPrint.ShowDialog()
                         objRptPrint = Nothing
                     End If
-                Case 6 'F6　即印字
+                Case C_F即印刷 'F6　即印字
                     '印刷範囲チェック
                     If fncCheckCreatePrintData() = False Then
                         Exit Sub
@@ -2124,7 +2124,7 @@ Partial Public Class mFrmMT0230
                     Call subCreatePrintData()
 
                     If mdecRec_Cnt > 0 Then
-                        gintPrintType = 2 '商品印字(一覧)
+                        gintPrintType = PrintType.DIRECT_PRINT '商品印字(一覧)
                         With gobjCommDB
                             If .FncGET_MSG(24, 24) Then
                                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
@@ -2147,7 +2147,7 @@ Partial Public Class mFrmMT0230
                         Call gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
                     End If
-                Case 7 'F7 PDF
+                Case C_FＰＤＦ 'F7 PDF
                     '印刷範囲チェック
                     If fncCheckCreatePrintData() = False Then
                         Exit Sub
@@ -2167,7 +2167,7 @@ Partial Public Class mFrmMT0230
                         If fncOutputPdf() <> 0 Then
                             Exit Sub
                         Else
-                            gintPrintType = 3 ''PDF作成
+                            gintPrintType = PrintType.PDF ''PDF作成
                             objRptPrint.ShowDialog()
                             objRptPrint = Nothing
 
@@ -2180,7 +2180,7 @@ Partial Public Class mFrmMT0230
 
                         Call .CntFP.cntsubFP_Disp(5)
                     End If
-                Case 8 'F8 CSV
+                Case C_FＣＳＶ 'F8 CSV
                     '印刷範囲チェック
                     If fncCheckCreatePrintData() = False Then
                         Exit Sub
