@@ -326,19 +326,19 @@ Module ModMT0230_Main
 
     Public g日付管理 As New cls共通.mCls日付管理
     'キー色設定------------------------------------------------------
-    Public gcolF表示 As Color = Color.FromArgb(CType(&H28, Integer), CType(&HFF, Integer), CType(&H28, Integer))
-    Public gcolF即印字 As Color = Color.FromArgb(CType(&HFF, Integer), CType(&H82, Integer), CType(&H0, Integer))
-    Public gcolFＰＤＦ As Color = Color.FromArgb(CType(&HFF, Integer), CType(&H0, Integer), CType(&H82, Integer))
-    Public gcolFＣＳＶ As Color = Color.FromArgb(CType(&H0, Integer), CType(&H82, Integer), CType(&HFF, Integer))
+    Public gcolF表示 As Color = Color.FromArgb(&H28, &HFF, &H28)
+    Public gcolF即印字 As Color = Color.FromArgb(&HFF, &H82, &H0)
+    Public gcolFＰＤＦ As Color = Color.FromArgb(&HFF, &H0, &H82)
+    Public gcolFＣＳＶ As Color = Color.FromArgb(&H0, &H82, &HFF)
     '------------------------------------------------
-    Public gcolB表示 As Color = Color.FromArgb(CType(&HBE, Integer), CType(&HFF, Integer), CType(&HBE, Integer))
+    Public gcolB表示 As Color = Color.FromArgb(&HBE, &HFF, &HBE)
     ''' <summary>
     ''' Pale background partners of the key colours above, paired by name. For example, 表示 is
     ''' (40,255,40) on (190,255,190), and 即印字 is (255,130,0) on (255,255,190).
     ''' </summary>
-    Public gcolB即印字 As Color = Color.FromArgb(CType(&HFF, Integer), CType(&HFF, Integer), CType(&HBE, Integer))
-    Public gcolBＰＤＦ As Color = Color.FromArgb(CType(&HFF, Integer), CType(&HBE, Integer), CType(&HFF, Integer))
-    Public gcolBＣＳＶ As Color = Color.FromArgb(CType(&HBE, Integer), CType(&HFF, Integer), CType(&HFF, Integer))
+    Public gcolB即印字 As Color = Color.FromArgb(&HFF, &HFF, &HBE)
+    Public gcolBＰＤＦ As Color = Color.FromArgb(&HFF, &HBE, &HFF)
+    Public gcolBＣＳＶ As Color = Color.FromArgb(&HBE, &HFF, &HFF)
     Public gdtbMain As New DataTable
     Public gdtbSyohn_H As New DataTable
     Public gdtbKyaku_H As New DataTable
