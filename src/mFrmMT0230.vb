@@ -760,43 +760,43 @@ Partial Public Class mFrmMT0230
         strTemp = Split(mXml画面定義.Xml得意先, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_得意先)
 
-        strTemp = Split(mXml画面定義.Xml担当者, ",")   'データを「,」単位に分割6
+        strTemp = Split(mXml画面定義.Xml担当者, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_担当者)
 
-        strTemp = Split(mXml画面定義.Xmlクラス, ",")   'データを「,」単位に分割6
+        strTemp = Split(mXml画面定義.Xmlクラス, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_クラス)
 
-        strTemp = Split(mXml画面定義.Xml委託, ",")   'データを「,」単位に分割6
+        strTemp = Split(mXml画面定義.Xml委託, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_委託)
 
-        strTemp = Split(mXml画面定義.Xmlレポート, ",")   'データを「,」単位に分割6
+        strTemp = Split(mXml画面定義.Xmlレポート, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_レポート)
 
-        strTemp = Split(mXml画面定義.Xmlレジ, ",")   'データを「,」単位に分割7
+        strTemp = Split(mXml画面定義.Xmlレジ, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_レジ)
 
-        strTemp = Split(mXml画面定義.Xml品番, ",")   'データを「,」単位に分割7
+        strTemp = Split(mXml画面定義.Xml品番, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_品番)
 
-        strTemp = Split(mXml画面定義.Xmlカラー, ",")   'データを「,」単位に分割7
+        strTemp = Split(mXml画面定義.Xmlカラー, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_カラー)
 
-        strTemp = Split(mXml画面定義.Xmlサイズ, ",")   'データを「,」単位に分割7
+        strTemp = Split(mXml画面定義.Xmlサイズ, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_サイズ)
 
-        strTemp = Split(mXml画面定義.Xml季節, ",")   'データを「,」単位に分割7
+        strTemp = Split(mXml画面定義.Xml季節, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_季節)
 
-        strTemp = Split(mXml画面定義.Xml年月日, ",")   'データを「,」単位に分割7
+        strTemp = Split(mXml画面定義.Xml年月日, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_年月日)
 
-        strTemp = Split(mXml画面定義.Xml年月日２, ",")   'データを「,」単位に分割8
+        strTemp = Split(mXml画面定義.Xml年月日２, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_年月日２)
 
-        strTemp = Split(mXml画面定義.Xml年月日３, ",")   'データを「,」単位に分割8
+        strTemp = Split(mXml画面定義.Xml年月日３, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_年月日３)
 
-        strTemp = Split(mXml画面定義.Xml年月日４, ",")   'データを「,」単位に分割8
+        strTemp = Split(mXml画面定義.Xml年月日４, ",")   'データを「,」単位に分割する
         Call sub各項目定義変換処理(strTemp, C_年月日４)
 
         strTemp = Split(mXml画面定義.Xmlチェック1, ",")
@@ -1750,8 +1750,6 @@ Partial Public Class mFrmMT0230
     End Sub
 
     Private Sub subOutputMainCsv()
-
-        Dim intCnt As Integer = 0
 
         With gobjCommDB
             If .FncGET_MSG(26, 26) Then
