@@ -465,7 +465,6 @@ Module ModMT0230_Main
         (ByVal strSort As String, _
         ByRef dtbSortTarget As DataTable)
         Dim dvSort As DataView
-        Dim intCntIndex As Integer
         Dim dtbSortData As DataTable
         Dim dtrSortData As DataRowView
 
